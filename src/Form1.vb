@@ -304,7 +304,7 @@ Public Class Form1
 
                         ' Counterparty lookup is by full NIP when the checkbox is on, otherwise by
                         ' code. If the lookup fails, the record with ID 1 is used when
-                        ' !NIEOKREŚLONY! is chosen; otherwise JK_OPT_Dodaj_KNT creates one. An
+                        ' !NIEOKREŚLONY! is chosen; otherwise Dodaj_KNT_New creates one. An
                         ' empty NIP or a Nothing code goes straight to ID 1.
                         If CheckBox_Odszukuj_po_NIPie.Checked Then
                             If Dokument_EDK.Podmiot.Nip_Pelny.Trim <> "" Then
@@ -321,7 +321,7 @@ Public Class Form1
                                         If Dokument_EDK.Podmiot.Nip_Pelny.Trim <> "" Then
 
                                             Try
-                                                Kontrahent = DirectCast(JK_OPT_Dodaj_KNT(JK_OPT_Login, JK_OPT_Sesja, Dokument_EDK.Podmiot, False, True), CDNHeal.Kontrahent)
+                                                Kontrahent = Dodaj_KNT_New(Dokument_EDK.Podmiot)
                                             Catch ex1 As Exception
                                                 oo()
                                             End Try
@@ -348,7 +348,7 @@ Public Class Form1
                                     Else
                                         If Dokument_EDK.Podmiot.Kod.Trim <> "" Then
                                             Try
-                                                Kontrahent = DirectCast(JK_OPT_Dodaj_KNT(JK_OPT_Login, JK_OPT_Sesja, Dokument_EDK.Podmiot, True, True), CDNHeal.Kontrahent)
+                                                Kontrahent = Dodaj_KNT_New(Dokument_EDK.Podmiot)
                                             Catch ex1 As Exception
                                                 oo()
                                             End Try
@@ -373,17 +373,17 @@ Public Class Form1
                         If ComboBox_Przychody_Koszty.Text = "kosztowe" Then
 
                             _EwidencjaDodatkowa.Typ = 102 'zakup
-                            ' The register names here are fixed literals. The Rejestr and
-                            ' Kategoria stored on each entry while loading the sheet are not read
-                            ' in this method.
-                            _EwidencjaDodatkowa.Rejestr = "KOSZTY"
 
                         Else
 
                             _EwidencjaDodatkowa.Typ = 101 'sprzedaż
-                            _EwidencjaDodatkowa.Rejestr = "PRZYCHODY"
 
                         End If
+
+                        ' The register and category are the ones each entry got from the settings
+                        ' while loading the sheet.
+                        _EwidencjaDodatkowa.Rejestr = Dokument_EDK.Rejestr
+                        _EwidencjaDodatkowa.Kategoria = Dokument_EDK.Kategoria
 
                         _EwidencjaDodatkowa.DataDok = Dokument_EDK.DataZapisu 'odbiorca
                         _EwidencjaDodatkowa.DataOpe = Dokument_EDK.DataOperacji  'odbiorca
