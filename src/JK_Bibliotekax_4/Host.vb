@@ -44,8 +44,7 @@ Public Module Host
     ''' <summary>The Polish name of an EU country from its code, else "".</summary>
     Public Function JK_Oddaj_Kraj_UE_Nazwa(Kod As String) As String
         Dim Nazwa As String = ""
-        Kraje_UE.TryGetValue((Kod & "").Trim.ToUpper, Nazwa)
-        Return Nazwa
+        Return If(Kraje_UE.TryGetValue((Kod & "").Trim.ToUpper, Nazwa), Nazwa, "")
     End Function
 
 End Module

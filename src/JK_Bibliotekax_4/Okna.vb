@@ -41,7 +41,7 @@ Public Module Okna
             Dim Uklad As New TableLayoutPanel With {.AutoSize = True, .ColumnCount = 2, .Padding = New Padding(10)}
             Dim OK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .BackColor = SystemColors.Control}
             Uklad.Controls.Add(New PictureBox With {.Image = If(Ikona = _Ikona.Blad, SystemIcons.Error, SystemIcons.Information).ToBitmap, .SizeMode = PictureBoxSizeMode.AutoSize})
-            Uklad.Controls.Add(New Label With {.AutoSize = True, .MaximumSize = New Size(500, 0), .Text = Trim(Tekst & "|" & Tekst2).Replace("|", vbNewLine)})
+            Uklad.Controls.Add(New Label With {.AutoSize = True, .MaximumSize = New Size(500, 0), .Text = (Tekst & If(Tekst2 <> "", "|" & Tekst2, "")).Replace("|", vbNewLine)})
             Uklad.Controls.Add(OK, 1, 1)
             Okno.Controls.Add(Uklad)
             Okno.AcceptButton = OK
