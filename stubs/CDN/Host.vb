@@ -48,6 +48,21 @@ Namespace CDNBase
         End Sub
     End Class
 
+    ''' <summary>A collection of a session: what AddNew gives is saved with the session.</summary>
+    Public MustInherit Class Kolekcja(Of T As New)
+        Protected ReadOnly Sesja As AdoSession
+
+        Protected Sub New(Sesja As AdoSession)
+            Me.Sesja = Sesja
+        End Sub
+
+        Public Function AddNew() As T
+            Dim Nowy As New T
+            Sesja.Obiekty.Add(Nowy)
+            Return Nowy
+        End Function
+    End Class
+
     ''' <summary>The host's saved data.</summary>
     Public NotInheritable Class Dane
         Public Shared ReadOnly Kontrahenci As New List(Of CDNHeal.Kontrahent) From {New CDNHeal.Kontrahent With {.ID = 1, .Akronim = "!NIEOKREŚLONY!"}}
@@ -59,10 +74,10 @@ End Namespace
 Namespace CDNHeal
 
     Public Class Kontrahenci
-        Private ReadOnly Sesja As CDNBase.AdoSession
+        Inherits CDNBase.Kolekcja(Of Kontrahent)
 
         Friend Sub New(Sesja As CDNBase.AdoSession)
-            Me.Sesja = Sesja
+            MyBase.New(Sesja)
         End Sub
 
         ''' <summary>Filters such as "Knt_KntID = 1", "Knt_Kod = 'A''B'" or "Knt_NipPelny = '…'"; throws when nothing matches.</summary>
@@ -89,12 +104,6 @@ Namespace CDNHeal
                 Case "KNT_NIPPELNY" : Return Knt.NumerNIP.NIPKraj & Knt.NumerNIP.NipE
             End Select
             Throw New ArgumentException("Nieznane pole: " & Nazwa)
-        End Function
-
-        Public Function AddNew() As Kontrahent
-            Dim Knt As New Kontrahent
-            Sesja.Obiekty.Add(Knt)
-            Return Knt
         End Function
     End Class
 
@@ -156,17 +165,11 @@ End Namespace
 Namespace CDNRVAT
 
     Public Class EwidencjeDodatkowe
-        Private ReadOnly Sesja As CDNBase.AdoSession
+        Inherits CDNBase.Kolekcja(Of EwidencjaDodatkowa)
 
         Friend Sub New(Sesja As CDNBase.AdoSession)
-            Me.Sesja = Sesja
+            MyBase.New(Sesja)
         End Sub
-
-        Public Function AddNew() As EwidencjaDodatkowa
-            Dim Zapis As New EwidencjaDodatkowa
-            Sesja.Obiekty.Add(Zapis)
-            Return Zapis
-        End Function
     End Class
 
     Public Class EwidencjaDodatkowa
