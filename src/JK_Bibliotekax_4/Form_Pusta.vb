@@ -23,11 +23,14 @@ Public Class Form_Pusta
         _Form_Opcje.Controls.Clear()
         Dim Tabela As New TableLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .ColumnCount = 3}
         For Each Parametr In MyApp_Par_Dodatkowe.Parametry.Values
-            Dim Edytor As Control = New TextBox With {.Text = Rejestr_Odczytaj(Parametr.Nazwa)}
-            If Parametr.Dozwolone IsNot Nothing Then
+            Dim Wartosc = Rejestr_Odczytaj(Parametr.Nazwa)
+            Dim Edytor As Control
+            If Parametr.Dozwolone Is Nothing Then
+                Edytor = New TextBox With {.Text = Wartosc}
+            Else
                 Edytor = New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
                 CType(Edytor, ComboBox).Items.AddRange(Parametr.Dozwolone)
-                CType(Edytor, ComboBox).SelectedItem = Rejestr_Odczytaj(Parametr.Nazwa)
+                CType(Edytor, ComboBox).SelectedItem = Wartosc
             End If
             Edytor.Name = Parametr.Nazwa
             Edytor.Width = 250

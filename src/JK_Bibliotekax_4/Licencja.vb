@@ -11,13 +11,18 @@ Public Module Licencja
     ''' <summary>The documents of the demo package used so far.</summary>
     Public ReadOnly Property _Licencja_Ile_Pozycji_DEMO As Integer
         Get
-            Return CInt(Val(Rejestr_Odczytaj("Licencja DEMO " & _Licencja_NIP)))
+            Return CInt(Val(Rejestr_Odczytaj(Licznik(_Licencja_NIP))))
         End Get
     End Property
 
     Public Sub JK_Komunikacja_Zapisz_Zmiany_Licencja_Ile_Pozycji_DEMO(Ile As Integer, NIP As String)
-        Rejestr_Zapisz("Licencja DEMO " & NIP, (Val(Rejestr_Odczytaj("Licencja DEMO " & NIP)) + Ile).ToString, True)
+        Rejestr_Zapisz(Licznik(NIP), (Val(Rejestr_Odczytaj(Licznik(NIP))) + Ile).ToString, True)
     End Sub
+
+    ''' <summary>The registry value that counts the documents of that NIP's demo package.</summary>
+    Private Function Licznik(NIP As String) As String
+        Return "Licencja DEMO " & NIP
+    End Function
 
     ''' <summary>True once the demo package is used up; then, when Komunikat, says so in the status window.</summary>
     Public Function _Czy_Wersja_Ograniczona_Przekroczona(Komunikat As Boolean) As Boolean
