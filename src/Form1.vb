@@ -121,8 +121,8 @@ Public Class Form1
 
                 sesja_KNT = JK_OPT_Login.CreateSession
                 Podmioty = sesja_KNT.CreateObject("CDN.Kontrahenci")
-                ' Starts from the record with ID 1, which stays in rKontrahent when neither branch
-                ' below creates a new one.
+                ' Starts from the record with ID 1, which stays in rKontrahent, unchanged and unsaved,
+                ' when neither branch below creates a new one.
                 rKontrahent = Podmioty.Item(" Knt_KntID = 1 ")
 
                 Dim Czy_NIP_poprawny As Boolean = True
@@ -168,7 +168,7 @@ Public Class Form1
 
                 End If
 
-                If Podmiot.Nip_Pelny.Trim <> "" Or Podmiot.Kod.Trim <> "" Then
+                If (Czy_NIP_poprawny And Podmiot.Nip.Trim <> "") Or Podmiot.Kod.Trim <> "" Then
 
                     Dim Kraj_UE As String = JK_Oddaj_Kraj_UE_Nazwa((rKontrahent.NumerNIP.NIPKraj & "").ToString.Trim)
 
@@ -476,6 +476,7 @@ Public Class Form1
                 ' The "TABLE" restriction lists the workbook's sheets. Each TABLE_NAME is later
                 ' used in brackets as the FROM target.
                 schemaTable = excelConnection.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+                excelConnection.Dispose()
 
                 ComboBox_Arkusz.DataSource = schemaTable
 

@@ -39,6 +39,18 @@ Public Class Import
                       Assert.All(Nowe, Sub(e) Assert.Equal({"101", "przychody", "SPRZED.TOWARÓW", "1"}, {e.Typ.ToString, e.Rejestr, e.Kategoria, e.Podmiot.ID.ToString}))
                       Assert.DoesNotContain(CDNBase.Dane.Kontrahenci, Function(k) k.Akronim.StartsWith("NOWY"))
                   End Sub)
+        Rejestr_Zapisz("Nazwa kolumny - podmiot NIP", "NIP", True)
+        Try
+            Na_Formie(Sub(Forma)
+                          ' The second row's NIP, DE1, fails the check and the row has no code.
+                          Wczytaj(Forma, "Nowi$")
+                          CDNBase.Dane.Kontrahenci.Single(Function(k) k.ID = 1).Nazwa1 = "Nieokreślony"
+                          Assert.Equal({1, 1}, Importuj(Forma).Select(Function(e) e.Podmiot.ID))
+                          Assert.Equal("Nieokreślony", CDNBase.Dane.Kontrahenci.Single(Function(k) k.ID = 1).Nazwa1)
+                      End Sub)
+        Finally
+            Rejestr_Zapisz("Nazwa kolumny - podmiot NIP", "BRAK", True)
+        End Try
     End Sub
 
     <Fact>
