@@ -363,7 +363,7 @@ Public Class Form1
                         End If
 
                         _EwidencjaDodatkowa.PodmiotTyp = Kontrahent.PodmiotTyp
-                        _EwidencjaDodatkowa.PodmiotTyp = Kontrahent.ID
+                        _EwidencjaDodatkowa.PodmiotID = Kontrahent.ID
                         _EwidencjaDodatkowa.Podmiot = Kontrahent
                         _EwidencjaDodatkowa.NipE = Kontrahent.NipE
                         _EwidencjaDodatkowa.NumerObcy = Dokument_EDK.NrDokumentu

@@ -15,7 +15,7 @@ Public Class Import
                       Dim Nowe = Importuj(Forma)
                       Assert.Equal({"FV/1/2026", "FV/2/2026", "FV/3/2026"}, Nowe.Select(Function(e) e.NumerObcy))
                       Assert.Equal({"ALFA", "BETA", "ALFA"}, Nowe.Select(Function(e) e.Podmiot.Akronim))
-                      Assert.All(Nowe, Sub(e) Assert.Equal({"102", "koszty", "MAT. PODSTAWOWE"}, {e.Typ.ToString, e.Rejestr, e.Kategoria}))
+                      Assert.All(Nowe, Sub(e) Assert.Equal({"102", "koszty", "MAT. PODSTAWOWE", "1"}, {e.Typ.ToString, e.Rejestr, e.Kategoria, e.PodmiotTyp.ToString}))
                       Assert.Equal(250.5D, Nowe(1).KwotaRazem)
                       Assert.False(Forma.Button_Zapisz.Enabled)
                       With Form_Status_Formatka.Opis

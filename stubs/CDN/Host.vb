@@ -176,6 +176,7 @@ Namespace CDNRVAT
         Public ID As Integer
         Public Typ As Integer
         Public PodmiotTyp As Integer
+        Public PodmiotID As Integer
         Public Podmiot As CDNHeal.Kontrahent
         Public NipE As String = ""
         Public NumerObcy As String = ""
