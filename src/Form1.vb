@@ -1,7 +1,6 @@
 Imports CDNBase
 Imports CDNHeal
 Imports CDNRVAT
-Imports Exceptions = System.Exception
 Imports JK_Bibliotekax_4
 Imports JK_ImportVAT_Edinet
 
@@ -407,7 +406,7 @@ Public Class Form1
                             Form_Status_Dodaj_Opis("#CBłąd generowania zapisu EDK! - duplikacja z dokumentem(ami): " & Rezultat)
                         End If
 
-                    Catch ex As Exceptions
+                    Catch ex As Exception
 
                         If Not IsNothing(ex.InnerException) Then
                             Form_Status_Dodaj_Opis("#CBłąd generowania zapisu EDK! " & vbNewLine & _
@@ -421,7 +420,7 @@ Public Class Form1
                     End Try
 
 
-                Catch ex As Exceptions
+                Catch ex As Exception
                     Form_Status_Dodaj_Opis("#CBłąd! => " & Dokument_EDK.NrDokumentu)
                 End Try
 
@@ -772,7 +771,7 @@ Wyjscie:
                              "||Ilość dokumentów do importu: " & _Dokumenty.Dokumenty_EDK.Length, "", _Button_Ikona.OK)
                 TSL_Status.Text = "dane gotowe do importu"
 
-            Catch ex As Exceptions
+            Catch ex As Exception
                 JK_Progres_Ukryj(JK_Progres)
                 JK_Komunikat(_Tlo.Czerwone, _Ikona.Blad, "Błąd", ex.Message, "", _Button_Ikona.OK)
                 TSL_Status.Text = "nie udało się wczytać danych!"
