@@ -273,7 +273,6 @@ Public Class Form1
 
             Form_Status_Dodaj_Opis("Liczba dokumentów do przeniesienia: " & _Dokumenty.Dokumenty_EDK.Count)
 
-            Dim i = 0
             Dim ilosc_all_dok = _Dokumenty.Dokumenty_EDK.Count
 
             For Each Dokument_EDK In _Dokumenty.Dokumenty_EDK
@@ -470,7 +469,7 @@ Public Class Form1
 
             If Button_WczytajArkusz.Enabled Then
 
-                Dim schemaTable As New DataTable
+                Dim schemaTable As DataTable
 
                 ' The "TABLE" restriction lists the workbook's sheets. Each TABLE_NAME is later
                 ' used in brackets as the FROM target.
@@ -517,15 +516,7 @@ Public Class Form1
                 connectionString = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & OpenFileDialog1.FileName & ";Extended Properties='Excel 12.0;IMEX=1;HDR=YES';"
 
                 Dim sql As String = "SELECT  * FROM  [" & ComboBox_Arkusz.Text.Trim & "]  "
-                Dim oledbAdapter As New OleDb.OleDbDataAdapter(sql, connectionString)
-
-                Dim DT2 As New DataTable
-                oledbAdapter.Fill(DT2)
-
-                oledbAdapter.Dispose()
-
-                Dim Mysql As String = "SELECT * FROM  [" & ComboBox_Arkusz.Text.Trim & "] "
-                Dim adapter As New OleDb.OleDbDataAdapter(Mysql, connectionString)
+                Dim adapter As New OleDb.OleDbDataAdapter(sql, connectionString)
 
                 dt = New DataTable
                 adapter.Fill(dt)
