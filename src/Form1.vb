@@ -561,7 +561,7 @@ Public Class Form1
                 Dim Pozycja As New JK_Struktury.Dokumenty_EDK_Class.Dokument_EDK_Class
 
                 Dim Nr As Integer = 0
-                Dim DodajNowyElement_FLAG As Boolean = False
+                Dim DodajDoIstniejacego_FLAG As Boolean = False
 
                 'lista nazw pól w XLS , w celu sprwdzania czy np pole data wystawienia istnieje
 
@@ -608,11 +608,11 @@ Public Class Form1
 
                 For Each r As DataRow In dt.Rows
 
-                    ' DodajNowyElement_FLAG is True only when this row matched an existing monthly
+                    ' DodajDoIstniejacego_FLAG is True only when this row matched an existing monthly
                     ' entry in summary mode; the amount is then added to that entry instead of
                     ' creating a new one. In "osobno" mode it stays False, so every row becomes
                     ' its own entry.
-                    DodajNowyElement_FLAG = False
+                    DodajDoIstniejacego_FLAG = False
 
                     If RadioButton_Sumaryczny.Checked Then
 
@@ -628,7 +628,7 @@ Public Class Form1
                                         ' with amounts 100 and 250,5 give a single entry of 350,5.
                                         If Format(_Dokumenty.Dokumenty_EDK(Nr).DataZapisu, "yyyy-MM") = Format(r.Item(Nazwa_kolumny_data_zapisu), "yyyy-MM") Then
                                             Pozycja = _Dokumenty.Dokumenty_EDK(Nr)
-                                            DodajNowyElement_FLAG = True
+                                            DodajDoIstniejacego_FLAG = True
                                             GoTo Wyjscie
                                         End If
                                     Next
@@ -637,7 +637,7 @@ Public Class Form1
                                     For Nr = 0 To _Dokumenty.Dokumenty_EDK.Length - 1
                                         If Format(_Dokumenty.Dokumenty_EDK(Nr).DataWystawienia, "yyyy-MM") = Format(r.Item(Nazwa_kolumny_data_wystawienia), "yyyy-MM") Then
                                             Pozycja = _Dokumenty.Dokumenty_EDK(Nr)
-                                            DodajNowyElement_FLAG = True
+                                            DodajDoIstniejacego_FLAG = True
                                             GoTo Wyjscie
                                         End If
                                     Next
@@ -646,7 +646,7 @@ Public Class Form1
 
                                     For Nr = 0 To _Dokumenty.Dokumenty_EDK.Length - 1
                                         If Format(_Dokumenty.Dokumenty_EDK(Nr).DataOperacji, "yyyy-MM") = Format(r.Item(Nazwa_kolumny_data_operacji), "yyyy-MM") Then
-                                            DodajNowyElement_FLAG = True
+                                            DodajDoIstniejacego_FLAG = True
                                             Pozycja = _Dokumenty.Dokumenty_EDK(Nr)
                                             GoTo Wyjscie
                                         End If
@@ -658,7 +658,7 @@ Public Class Form1
                     End If
 
 Wyjscie:
-                    If DodajNowyElement_FLAG Then
+                    If DodajDoIstniejacego_FLAG Then
                         ' The dot is turned into a comma before CDbl, which parses with the
                         ' current culture, so this relies on a comma decimal separator: "12.50"
                         ' becomes "12,50" and gives 12,5.
