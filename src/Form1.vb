@@ -88,7 +88,7 @@ Public Class Form1
             If .Rows.Count > 0 Then
                 ' sprawdzanie_NIP becomes True only for the value "1"; when no row is found it
                 ' keeps its default of True.
-                sprawdzanie_NIP = IIf(.Rows(0).Item("Fir_Wartosc") = "1", True, False)
+                sprawdzanie_NIP = .Rows(0).Item("Fir_Wartosc") = "1"
             End If
 
         End With
@@ -156,7 +156,7 @@ Public Class Form1
 
                     If Podmiot.Kod.Trim <> "" Then
                         rKontrahent = Podmioty.addNew
-                        rKontrahent.Akronim = IIf(Podmiot.Kod.Trim <> "", Podmiot.Kod.Trim, "!NIEOKREŚLONY!")
+                        rKontrahent.Akronim = Podmiot.Kod.Trim
                         rKontrahent.NumerNIP.NIPKraj = IIf(Podmiot.Nip_Kraj <> "PL", Podmiot.Nip_Kraj, "")
                         rKontrahent.NumerNIP.NipE = Podmiot.Nip
                         rKontrahent.KrajISO = JK_Oddaj_Kraj_UE_ISO(Podmiot.Adres.Kraj)
@@ -169,7 +169,7 @@ Public Class Form1
 
                 If (Czy_NIP_poprawny And Podmiot.Nip.Trim <> "") Or Podmiot.Kod.Trim <> "" Then
 
-                    Dim Kraj_UE As String = JK_Oddaj_Kraj_UE_Nazwa((rKontrahent.NumerNIP.NIPKraj & "").ToString.Trim)
+                    Dim Kraj_UE As String = JK_Oddaj_Kraj_UE_Nazwa((rKontrahent.NumerNIP.NIPKraj & "").Trim)
 
                     ' Export is set from three facts: a country other than Poland, a NIP present,
                     ' and NIPKraj mapped to an EU name. A foreign country with no NIP and no EU
@@ -184,13 +184,13 @@ Public Class Form1
                         rKontrahent.Export = 0
                     End If
 
-                    rKontrahent.Nazwa1 = (Podmiot.Nazwa1 & "").ToString.Trim
-                    rKontrahent.Nazwa2 = (Podmiot.Nazwa2 & "").ToString.Trim
-                    rKontrahent.Nazwa3 = (Podmiot.Nazwa3 & "").ToString.Trim
-                    rKontrahent.Adres.Ulica = (Podmiot.Adres.Ulica & "").ToString.Trim
-                    rKontrahent.Adres.KodPocztowyZKreska = (Podmiot.Adres.KodPocztowy & "").ToString.Trim
-                    rKontrahent.Adres.Miasto = (Podmiot.Adres.Miasto & "").ToString.Trim
-                    rKontrahent.Adres.Kraj = (Podmiot.Adres.Kraj & "").ToString.Trim
+                    rKontrahent.Nazwa1 = (Podmiot.Nazwa1 & "").Trim
+                    rKontrahent.Nazwa2 = (Podmiot.Nazwa2 & "").Trim
+                    rKontrahent.Nazwa3 = (Podmiot.Nazwa3 & "").Trim
+                    rKontrahent.Adres.Ulica = (Podmiot.Adres.Ulica & "").Trim
+                    rKontrahent.Adres.KodPocztowyZKreska = (Podmiot.Adres.KodPocztowy & "").Trim
+                    rKontrahent.Adres.Miasto = (Podmiot.Adres.Miasto & "").Trim
+                    rKontrahent.Adres.Kraj = (Podmiot.Adres.Kraj & "").Trim
 
                     ' After saving, the record is read back by akronim through JK_OPT_Sesja, with
                     ' quotes doubled, and that object is what gets returned.
@@ -235,13 +235,13 @@ Public Class Form1
         sesja_KNT = JK_OPT_Login.CreateSession
         rKontrahent_KNT = sesja_KNT.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='!NIEOKREŚLONY!'")
 
-        rKontrahent_KNT.NipE = (Podmiot.Nip_Pelny & "").ToString.Trim
-        rKontrahent_KNT.Nazwa1 = (Podmiot.Nazwa1 & "").ToString.Trim
-        rKontrahent_KNT.Nazwa2 = (Podmiot.Nazwa2 & "").ToString.Trim
-        rKontrahent_KNT.Nazwa3 = (Podmiot.Nazwa3 & "").ToString.Trim
-        rKontrahent_KNT.Adres.Ulica = (Podmiot.Adres.Ulica & "").ToString.Trim
-        rKontrahent_KNT.Adres.KodPocztowyZKreska = (Podmiot.Adres.KodPocztowy & "").ToString.Trim
-        rKontrahent_KNT.Adres.Miasto = (Podmiot.Adres.Miasto & "").ToString.Trim
+        rKontrahent_KNT.NipE = (Podmiot.Nip_Pelny & "").Trim
+        rKontrahent_KNT.Nazwa1 = (Podmiot.Nazwa1 & "").Trim
+        rKontrahent_KNT.Nazwa2 = (Podmiot.Nazwa2 & "").Trim
+        rKontrahent_KNT.Nazwa3 = (Podmiot.Nazwa3 & "").Trim
+        rKontrahent_KNT.Adres.Ulica = (Podmiot.Adres.Ulica & "").Trim
+        rKontrahent_KNT.Adres.KodPocztowyZKreska = (Podmiot.Adres.KodPocztowy & "").Trim
+        rKontrahent_KNT.Adres.Miasto = (Podmiot.Adres.Miasto & "").Trim
 
         Return rKontrahent_KNT
 
