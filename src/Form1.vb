@@ -161,8 +161,6 @@ Public Class Form1
                         rKontrahent.NumerNIP.NipE = Podmiot.Nip
                         rKontrahent.KrajISO = JK_Oddaj_Kraj_UE_ISO(Podmiot.Adres.Kraj)
                         rKontrahent.Finalny = 1
-                    Else
-                        oo()
                     End If
 
                 End If
@@ -321,7 +319,6 @@ Public Class Form1
                                             Try
                                                 Kontrahent = Dodaj_KNT_New(Dokument_EDK.Podmiot)
                                             Catch ex1 As Exception
-                                                oo()
                                             End Try
 
                                         Else
@@ -348,7 +345,6 @@ Public Class Form1
                                             Try
                                                 Kontrahent = Dodaj_KNT_New(Dokument_EDK.Podmiot)
                                             Catch ex1 As Exception
-                                                oo()
                                             End Try
                                         Else
                                             Kontrahent = JK_OPT_Sesja.CreateObject("CDN.Kontrahenci").Item(" Knt_KntID = 1 ")
@@ -524,8 +520,6 @@ Public Class Form1
                 adapter.Dispose()
 
                 Button_Zapisz.Enabled = True
-
-                oo()
 
                 '*************************************************************************************************************************
 
@@ -790,7 +784,6 @@ Wyjscie:
         _Dokumenty = New JK_Struktury.Dokumenty_EDK_Class
 
         JKDGV.Odswiez_DGV(_Dokumenty.Dokumenty_EDK, True)
-        oo()
 
     End Sub
 

@@ -91,8 +91,4 @@ Public Module Okna
         Form_Status_Dodaj_Opis(Tekst & " " & ex.Message)
     End Sub
 
-    ''' <summary>An empty placeholder.</summary>
-    Public Sub oo()
-    End Sub
-
 End Module
